@@ -27,9 +27,9 @@ Partial Class EMR_ElectroNeurophysiology
                                 sbDiag.Append("? ")
                             End If
                             If IsDBNull(row("ICC_ORGICDCODE")) = False Then
-                                sbDiag.Append(row("ICC_ORGICDCODE") & " - " & row("ICD_DESC") & " </div>")
+                                sbDiag.Append(row("ICC_ORGICDCODE") & " - " & row("ICD_DESC") & vbCrLf)
                             Else
-                                sbDiag.Append(row("ICD_CODE") & " - " & row("ICD_DESC") & " </div>")
+                                sbDiag.Append(row("ICD_CODE") & " - " & row("ICD_DESC") & vbCrLf)
                             End If
                         Next
                         sbDiag.AppendLine(opconsultDto.OtherDiagnosis)
@@ -49,9 +49,9 @@ Partial Class EMR_ElectroNeurophysiology
                                 sbDiag.Append("? ")
                             End If
                             If IsDBNull(row("ICC_ORGICDCODE")) = False Then
-                                sbDiag.Append(row("ICC_ORGICDCODE") & " - " & row("ICD_DESC") & " </div>")
+                                sbDiag.Append(row("ICC_ORGICDCODE") & " - " & row("ICD_DESC") & vbCrLf)
                             Else
-                                sbDiag.Append(row("ICD_CODE") & " - " & row("ICD_DESC") & " </div>")
+                                sbDiag.Append(row("ICD_CODE") & " - " & row("ICD_DESC") & vbCrLf)
                             End If
                         Next
                         sbDiag.AppendLine(ipconsultDto.IPOthrDiagnosis)
@@ -92,8 +92,8 @@ Partial Class EMR_ElectroNeurophysiology
             Else
                 ElectroDto.PAT_TYPE = "I"
             End If
-            ElectroDto.MEDICATION = paramData("medication").Replace("'", "''")
-            ElectroDto.DIAGNOSIS = paramData("diagnosis").Replace("'", "''")
+            ElectroDto.MEDICATION = paramData("medication")
+            ElectroDto.DIAGNOSIS = paramData("diagnosis")
             commFun.ConvertToDate(paramData("date"), ElectroDto.PHY_DATE, "dd/MM/yyyy")
             ElectroDto.NERVE1 = paramData("nerve1")
             ElectroDto.NERVE2 = paramData("nerve2")
@@ -203,5 +203,14 @@ Partial Class EMR_ElectroNeurophysiology
             commFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Return dict
         End Try
+    End Function
+
+    <WebMethod()>
+    Public Shared Function SearchDoctor(ByVal paramData As Dictionary(Of String, String)) As List(Of Dictionary(Of String, String))
+        Dim doctors As New List(Of Dictionary(Of String, String))
+        For Each row As DataRow In New DoctorBLL().SearchDoctor(paramData("name")).Rows
+            doctors.Add(New Dictionary(Of String, String) From {{"label", row("DOC_NAME") & ""}, {"value", row("DO_CODE") & ""}})
+        Next
+        Return doctors
     End Function
 End Class
