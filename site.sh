@@ -12,7 +12,9 @@ build() {
   (cd "$top" && npm install --no-audit --no-fund --silent)
   local ui="$top/src/jqueryui" mods="$top/node_modules"
   mkdir -p "$ui/js" "$ui/css/cupertino" "$top/src/CSS"
-  cp "$mods/jquery/jquery.min.js" "$mods/jquery-ui/jquery-ui.js" "$ui/js/"
+  cp "$mods/jquery/jquery.min.js" "$ui/js/"
+  # npm's jquery-ui.js starts with a require('jquery') line for bundlers; the page loads jQuery itself
+  tail -n +2 "$mods/jquery-ui/jquery-ui.js" > "$ui/js/jquery-ui.js"
   cp "$mods/jquery-ui/themes/cupertino/jquery-ui.css" "$ui/css/cupertino/jquery-ui-1.10.0.custom.css"
   cp "$mods/jquery-ui/themes/cupertino/jquery-ui.min.css" "$ui/css/cupertino/jquery-ui-1.10.0.custom.min.css"
   cp -r "$mods/jquery-ui/themes/cupertino/images" "$ui/css/cupertino/"
@@ -38,6 +40,7 @@ http {
   server {
     listen 127.0.0.1:$port;
     root $root;
+    location = /favicon.ico { return 204; }
     location / {
       fastcgi_split_path_info ^(.+\.aspx)(/.*)\$;
       include /etc/nginx/fastcgi_params;
@@ -60,10 +63,12 @@ CONF
 }
 
 stop_port() {
-  local run=/tmp/emr-site-$1 f
+  local run=/tmp/emr-site-$1 f pid
   for f in "$run/nginx.pid" "$run/mono.pid"; do
-    [ -f "$f" ] && kill "$(cat "$f")" 2>/dev/null || true
-    rm -f "$f"
+    [ -f "$f" ] || continue
+    pid=$(cat "$f"); rm -f "$f"
+    kill "$pid" 2>/dev/null || continue
+    while kill -0 "$pid" 2>/dev/null; do sleep 0.2; done
   done
 }
 
