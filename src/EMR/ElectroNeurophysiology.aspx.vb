@@ -85,7 +85,6 @@ Partial Class EMR_ElectroNeurophysiology
             ElectroDto.PT_NO = paramData("ptno")
             ElectroDto.DO_CODE = paramData("docode")
             ElectroDto.VSC_SLNO = paramData("visitNo")
-            ElectroDto.DO_CODE = paramData("docode")
             ElectroDto.PHY_CONSULTANT = paramData("consultantcode")
             If paramData("opip") = "OP" Then
                 ElectroDto.PAT_TYPE = "O"
