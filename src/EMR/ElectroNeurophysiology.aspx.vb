@@ -59,13 +59,13 @@ Partial Class EMR_ElectroNeurophysiology
                 End If
                 txtDiagnosis.Value = sbDiag.ToString
                 Dim invbll As New InvestigationBLL
-                Dim ipno As String = ""
+                Dim visitNo As String = ""
                 If Request("IPNO") <> "" Then
-                    ipno = Request("IPNO")
+                    visitNo = Request("IPNO")
                 Else
-                    ipno = Request("visitno")
+                    visitNo = Request("visitno")
                 End If
-                dtElectro = invbll.LoadElectroNeurophysiology(Request("pt_no"), ipno, Request("docode"), 0)
+                dtElectro = invbll.LoadElectroNeurophysiology(Request("pt_no"), visitNo, Request("docode"), 0)
                 If dtElectro.Rows.Count > 0 Then
                     hdnencode.Value = dtElectro.Rows(0)("PHY_CODE")
                     commFun.RunScript(Me, "SearchElectro();", True)
@@ -148,7 +148,7 @@ Partial Class EMR_ElectroNeurophysiology
                 dict.Add("encode", dtElectro.Rows(0)("PHY_CODE") & "")
                 If Val(paramData("encode")) = 0 Then
                     Dim sb As New StringBuilder()
-                    Dim sbDate As String = ""
+                    Dim phyDate As String = ""
                     sb.AppendLine("<table id='tblElectroSearch' class='TableData FS11' cellpadding='2' cellspacing='0'>")
                     sb.AppendLine("<thead>")
                     sb.AppendLine("<tr>")
@@ -163,11 +163,11 @@ Partial Class EMR_ElectroNeurophysiology
                         sb.AppendLine("<tr data-encode='" & row("PHY_CODE") & "'>")
                         sb.AppendLine("<td>" & sno & "</td>")
                         If Not IsDBNull(row("PHY_DATE")) Then
-                            sbDate = commFun.GetDateString(CDate(row("PHY_DATE")), "dd/MM/yyyy")
+                            phyDate = commFun.GetDateString(CDate(row("PHY_DATE")), "dd/MM/yyyy")
                         Else
-                            sbDate = ""
+                            phyDate = ""
                         End If
-                        sb.AppendLine("<td>" & sbDate & "</td>")
+                        sb.AppendLine("<td>" & phyDate & "</td>")
                         sb.AppendLine("<td>" & row("Doc_name") & "</td>")
                         sb.AppendLine("</tr>")
                         sno = sno + 1
